@@ -610,7 +610,7 @@ Public Class Form1
         Dim objFld As Scripting.Folder
 
         '選択中のマウスポインタを取得
-        Dim currentCursor As Cursor = Cursors.Current
+        Dim currentCursor As Cursor = Cursor.Current
         '現在のマウスポインタを待機中の形(ぐるぐる)に変える
         Cursor.Current = Cursors.WaitCursor
 
@@ -630,9 +630,6 @@ Public Class Form1
         'サイズを設定
         Me.mlngSourceSize += CLng(objFld.Size)
 
-        'COMオブジェクトの解放
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(objFld)
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(objFso)
 
         'マウスポインタを元に戻す
         Cursor.Current = currentCursor
@@ -664,9 +661,6 @@ Public Class Form1
         'サイズを設定
         Me.mlngSourceSize += CLng(objFile.Size)
 
-        'COMオブジェクトの解放
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(objFile)
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(objFso)
 
     End Function
 
