@@ -132,7 +132,7 @@ Public Class VirtualDirectory
     Public Function CheckUniqueRelativeFilePath(ByRef argMatchPath As String) As Boolean
 
         '▼2007/03/13 8.論理ミスの修正
-        If mcolComparableFile.Exists(AddressOf IsUniqueRelativePath) Then
+        If mcolComparableFile.TrueForAll(AddressOf IsUniqueRelativePath) Then
             ' argMatchPath is assigned only on the False path. On True, the caller's value is
             ' left unchanged.
             Return True
