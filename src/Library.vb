@@ -171,15 +171,19 @@ Public NotInheritable Class Library
     End Sub
 
     ''' <summary>
-    ''' Opens the file with the program associated with its type. Returns False if the file is
-    ''' missing or the launch throws.
+    ''' Opens the file with the program associated with its type, through xdg-open on Unix. Returns
+    ''' False if the file is missing or the launch throws.
     ''' </summary>
     Public Shared Function ShowFile(ByVal strFilePath As String) As Boolean
         Try
             'ファイルが存在するか確認する 
             If (System.IO.File.Exists(strFilePath)) Then
                 'ファイルの関連付けられたプログラムを実行する
-                System.Diagnostics.Process.Start(strFilePath)
+                If Environment.OSVersion.Platform = PlatformID.Unix Then
+                    System.Diagnostics.Process.Start("xdg-open", """" & strFilePath & """")
+                Else
+                    System.Diagnostics.Process.Start(strFilePath)
+                End If
                 Return True
             Else
                 Return False
