@@ -3,7 +3,7 @@
 #   bash ctu.sh test    builds CTU and its tests and runs them under Mono and Xvfb
 #   bash ctu.sh start   builds CTU and starts it (under Xvfb where no display is set)
 set -euo pipefail
-cd "$(dirname "$0")"
+here="$(cd "$(dirname "$0")" && pwd)"
 
 missing=()
 for package in mono-complete xvfb xdg-utils l3afpad python3-aiosmtpd; do
@@ -19,6 +19,7 @@ export MONO_IOMAP=all
 
 case "${1:-}" in
 test)
+    cd "$here"
     # An SMTP server on this machine for the mail tests, under the name and port the code uses.
     grep -qs '[[:space:]]mail\.example\([[:space:]]\|$\)' /etc/hosts || echo "127.0.0.1 mail.example" >> /etc/hosts
     export CTU_MAILDIR="$(mktemp -d)/Maildir"
@@ -34,11 +35,12 @@ test)
 start)
     # The report opens through xdg-open: in l3afpad, unless the user chose another program.
     grep -qs '^text/plain=' "${XDG_CONFIG_HOME:-$HOME/.config}/mimeapps.list" || xdg-mime default l3afpad.desktop text/plain
-    dotnet build src/CTU.vbproj -c Release
+    # It runs in the current folder, where the report goes by default.
+    dotnet build "$here/src/CTU.vbproj" -c Release
     if [ -n "${DISPLAY:-}" ]; then
-        exec mono src/bin/Release/net48/CTU.exe
+        exec mono "$here/src/bin/Release/net48/CTU.exe"
     fi
-    exec xvfb-run -a mono src/bin/Release/net48/CTU.exe
+    exec xvfb-run -a mono "$here/src/bin/Release/net48/CTU.exe"
     ;;
 *)
     echo "usage: bash ctu.sh test|start" >&2

@@ -171,8 +171,9 @@ Public NotInheritable Class Library
     End Sub
 
     ''' <summary>
-    ''' Opens the file with the program associated with its type, through xdg-open on Unix. Returns
-    ''' False if the file is missing or the launch throws.
+    ''' Opens the file with the program associated with its type, through xdg-open on Unix, which
+    ''' takes the path with "/" for the "\" that the default result path holds. Returns False if the
+    ''' file is missing or the launch throws.
     ''' </summary>
     Public Shared Function ShowFile(ByVal strFilePath As String) As Boolean
         Try
@@ -180,7 +181,7 @@ Public NotInheritable Class Library
             If (System.IO.File.Exists(strFilePath)) Then
                 'ファイルの関連付けられたプログラムを実行する
                 If Environment.OSVersion.Platform = PlatformID.Unix Then
-                    System.Diagnostics.Process.Start("xdg-open", """" & strFilePath & """")
+                    System.Diagnostics.Process.Start("xdg-open", """" & strFilePath.Replace("\", "/") & """")
                 Else
                     System.Diagnostics.Process.Start(strFilePath)
                 End If
