@@ -28,7 +28,8 @@ test)
     trap 'kill $smtp' EXIT
     dotnet build tests/CTU.Tests.vbproj -c Release
     for _ in $(seq 50); do (: </dev/tcp/127.0.0.1/50000) 2>/dev/null && break; sleep 0.2; done
-    runner="$(dotnet nuget locals global-packages --list | sed 's/^global-packages: //')xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
+    packages="$(dotnet nuget locals global-packages --list | sed 's/^global-packages: //; s|/$||')"
+    runner="$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
     # The tests keep their CTU.config away from the user's own.
     XDG_CONFIG_HOME="$(mktemp -d)" timeout 1200 xvfb-run -a mono "$runner" tests/bin/Release/net48/CTU.Tests.dll -noshadow -parallel none
     ;;
