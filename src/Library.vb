@@ -142,21 +142,23 @@ Public NotInheritable Class Library
         Try
             Dim mailAdFrom As New Net.Mail.MailAddress(strMessageFrom)
             Dim mailAdTo As New Net.Mail.MailAddress(strMessageTo)
-            Dim msg As New Net.Mail.MailMessage(mailAdFrom, mailAdTo)
+            ' Disposing its attachments closes the report file; Mono's MailMessage.Dispose leaves them open.
+            Using msg As New Net.Mail.MailMessage(mailAdFrom, mailAdTo), attachments As Net.Mail.AttachmentCollection = msg.Attachments
 
-            '件名と本文
-            msg.Subject = strMessageSubject
-            msg.Body = strMessageBody
+                '件名と本文
+                msg.Subject = strMessageSubject
+                msg.Body = strMessageBody
 
-            '添付ファイル
-            If File.Exists(strAttachFilePath) Then
-                Dim f As New Net.Mail.Attachment(strAttachFilePath)
-                msg.Attachments.Add(f)
-            End If
+                '添付ファイル
+                If File.Exists(strAttachFilePath) Then
+                    Dim f As New Net.Mail.Attachment(strAttachFilePath)
+                    msg.Attachments.Add(f)
+                End If
 
-            'SMTPサーバーを指定してメールを送信する
-            Dim smtp As New Net.Mail.SmtpClient("mail.example", 50000)
-            smtp.Send(msg)
+                'SMTPサーバーを指定してメールを送信する
+                Dim smtp As New Net.Mail.SmtpClient("mail.example", 50000)
+                smtp.Send(msg)
+            End Using
         Catch e As Net.Mail.SmtpException
             ' When the server rejects the size, the same message is sent again with no attachment.
             If e.StatusCode = Net.Mail.SmtpStatusCode.ExceededStorageAllocation Then

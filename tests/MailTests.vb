@@ -25,6 +25,8 @@ Public Class MailTests
         Assert.Contains("The all mission has completed.", message)
         Assert.Contains("CTUResult.txt", message)
         Assert.Contains(Convert.ToBase64String(Text.Encoding.ASCII.GetBytes("all matched")), message)
+        ' The next run writes the same report again.
+        File.WriteAllText(report, "next run")
     End Sub
 
     <Fact>
@@ -36,6 +38,7 @@ Public Class MailTests
         Dim message As String = Delivered()
         Assert.Contains("The all mission has completed.", message)
         Assert.DoesNotContain("CTUResult.txt", message)
+        File.WriteAllText(report, "next run")
     End Sub
 
     <Fact>
