@@ -855,10 +855,12 @@ Public Class Form1
         '親フォルダを設定している場合
         If Me.mblnDestSet = True AndAlso System.IO.Directory.Exists(argStrPath) = True Then
             If Not Me.DestDirectory_TextBox.Text = argStrPath Then
-                ' A source whose path appears inside the destination path is rejected. For
-                ' example, source C:\Data with destination C:\Data\Backup is refused. A source
-                ' equal to the destination passes the check above.
-                If Me.DestDirectory_TextBox.Text.Contains(argStrPath) Then
+                ' A source that is a folder above the destination is rejected, whatever the case.
+                ' For example, source C:\Data with destination C:\Data\Backup is refused, while
+                ' C:\Data with C:\DataBackup passes. A source equal to the destination passes the
+                ' check above.
+                Dim sep As Char = System.IO.Path.DirectorySeparatorChar
+                If (Me.DestDirectory_TextBox.Text & sep).StartsWith(argStrPath.TrimEnd(sep) & sep, StringComparison.OrdinalIgnoreCase) Then
                     MessageBox.Show("コピー先ディレクトリの親ディレクトリは設定できません。" & vbCrLf & _
                                     "Path:" & argStrPath, _
                                     "ERROR", MessageBoxButtons.OK, MessageBoxIcon.Error)

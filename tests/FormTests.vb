@@ -98,12 +98,14 @@ Public Class FormTests
             Drop(form.DestDirectory_TextBox, dest)
             Dim free As Long = CLng(form.FreeSpaceSize_Label.Text)
             Drop(form.SourcePath_ListView, folder, oneFile)
-            Dim texts As List(Of String) = Boxes(Sub() Drop(form.SourcePath_ListView, Make("other/c.txt", "x"), Root))
+            ' A folder whose path is only the start of the destination's name is no parent of it.
+            Dim prefix As String = Directory.CreateDirectory(Path.Combine(Root, "des")).FullName
+            Dim texts As List(Of String) = Boxes(Sub() Drop(form.SourcePath_ListView, Make("other/c.txt", "x"), Root, prefix))
 
             Dim rows As List(Of String()) = form.SourcePath_ListView.Items.Cast(Of ListViewItem).Select(AddressOf Cells).ToList()
             Assert.Equal({"folder", "8", "File folder"}, rows(0).Take(3))
             Assert.Equal({"c.txt", "7", "TXT File"}, rows(1).Take(3))
-            Assert.Equal({folder, oneFile}, rows.Select(Function(r) r(4)))
+            Assert.Equal({folder, oneFile, prefix}, rows.Select(Function(r) r(4)))
             Assert.Equal("15", form.SourceSize_Label.Text)
             Assert.Equal((free - 15).ToString(), form.AfterCopyFreeSpaceSize_Label.Text)
             Assert.Equal({"すでに選択されています。" & vbCrLf & "c.txt", "コピー先ディレクトリの親ディレクトリは設定できません。" & vbCrLf & "Path:" & Root}, texts)
