@@ -763,6 +763,8 @@ Public Class Form1
 
             '選択されたディレクトリ名を表示する
             Me.SetDestDirectory(objFoldDialog.SelectedPath)
+
+            Call Me.SetFreeSpaceProgressBar()
         End If
 
     End Sub
