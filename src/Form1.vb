@@ -614,26 +614,33 @@ Public Class Form1
         '現在のマウスポインタを待機中の形(ぐるぐる)に変える
         Cursor.Current = Cursors.WaitCursor
 
-        objFso = New Scripting.FileSystemObjectClass
-        objFld = objFso.GetFolder(argStrPath)
+        Try
+            objFso = New Scripting.FileSystemObjectClass
+            objFld = objFso.GetFolder(argStrPath)
 
-        'ファイルを一覧にする
-        Dim SubItems() As String = {objFld.Name, _
-                                    CStr(objFld.Size), _
-                                    objFld.Type, _
-                                    CStr(objFld.DateLastModified), _
-                                    objFld.Path}
+            'ファイルを一覧にする
+            Dim SubItems() As String = {objFld.Name, _
+                                        CStr(objFld.Size), _
+                                        objFld.Type, _
+                                        CStr(objFld.DateLastModified), _
+                                        objFld.Path}
 
-        '一覧に追加
-        Me.SourcePath_ListView.Items.Add(New ListViewItem(SubItems))
+            '一覧に追加
+            Me.SourcePath_ListView.Items.Add(New ListViewItem(SubItems))
 
-        'サイズを設定
-        Me.mlngSourceSize += CLng(objFld.Size)
+            'サイズを設定
+            Me.mlngSourceSize += CLng(objFld.Size)
 
-
-        'マウスポインタを元に戻す
-        Cursor.Current = currentCursor
-
+        Catch ex As Exception
+            ' A folder whose size can't be read, such as one holding a folder the user may not
+            ' read, is not added.
+            MessageBox.Show(ex.Message & vbCrLf & "Path:" & argStrPath, _
+                            "ERROR", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return False
+        Finally
+            'マウスポインタを元に戻す
+            Cursor.Current = currentCursor
+        End Try
 
     End Function
 
