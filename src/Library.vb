@@ -156,12 +156,14 @@ Public NotInheritable Class Library
                 End If
 
                 'SMTPサーバーを指定してメールを送信する
-                Dim smtp As New Net.Mail.SmtpClient("mail.example", 50000)
-                smtp.Send(msg)
+                Using smtp As New Net.Mail.SmtpClient("mail.example", 50000)
+                    smtp.Send(msg)
+                End Using
             End Using
         Catch e As Net.Mail.SmtpException
-            ' When the server rejects the size, the same message is sent again with no attachment.
-            If e.StatusCode = Net.Mail.SmtpStatusCode.ExceededStorageAllocation Then
+            ' When the server rejects the size of a message with an attachment, the same message is
+            ' sent once more without it.
+            If e.StatusCode = Net.Mail.SmtpStatusCode.ExceededStorageAllocation AndAlso strAttachFilePath <> "" Then
                 SendMail(strMessageFrom, strMessageTo, _
                          strMessageSubject, strMessageBody, "")
             Else

@@ -42,6 +42,15 @@ Public Class MailTests
     End Sub
 
     <Fact>
+    Public Sub MailRefusedWithoutReportIsNotSentAgain()
+        Dim body As String = String.Join(vbCrLf, Enumerable.Repeat(New String("x"c, 70), 2000))
+
+        Dim texts As List(Of String) = Boxes(Sub() Library.SendMail("CTU@administrator", Address, "The Message From CTU Application", body))
+
+        Assert.StartsWith("メールの送信に失敗しました。", Assert.Single(texts))
+    End Sub
+
+    <Fact>
     Public Sub ShowFileAnswersFalseForMissingFile()
         Assert.False(Library.ShowFile(Path.Combine(Root, "missing.txt")))
     End Sub
