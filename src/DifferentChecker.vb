@@ -71,9 +71,9 @@ Public Class DifferentChecker
         Result.Instance.ResetMaxLength()
 
         ''File-File比較の判定
-        If SettingData.Instance.Directorypath1.Count = 1 And SettingData.Instance.Directorypath2.Count = 1 _
-                        And IO.File.Exists(SettingData.Instance.Directorypath1(0)) _
-                        And IO.File.Exists(SettingData.Instance.Directorypath2(0)) Then
+        If SettingData.Instance.Directorypath1.Count = 1 AndAlso SettingData.Instance.Directorypath2.Count = 1 _
+                        AndAlso IO.File.Exists(SettingData.Instance.Directorypath1(0)) _
+                        AndAlso IO.File.Exists(SettingData.Instance.Directorypath2(0)) Then
             ''File比較
             CompOneFile(worker, e)
         Else

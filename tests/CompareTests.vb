@@ -80,15 +80,18 @@ Public Class CompareTests
     End Sub
 
     <Fact>
-    Public Sub SingleFileRootMatchesFileAtTopOfFolderRoot()
+    Public Sub FileRouteNeedsOneFileOnEachSide()
         Make("A/x.txt", "1")
         Dim oneFile As String = Make("B/x.txt", "1")
         SettingData.Instance.CheckSize = True
         Dim report As String = Nothing
 
         Assert.True(Compare({Path.Combine(Root, "A")}, {oneFile}, report))
-
         Assert.Contains("すべてのディレクトリ/ファイルが一致しました。", report)
+
+        ' With nothing on side 2, every file of side 1 is reported as found on one side only.
+        Assert.True(Compare({oneFile}, {}, report))
+        Assert.DoesNotContain("すべてのディレクトリ/ファイルが一致しました。", report)
     End Sub
 
     <Fact>
