@@ -209,6 +209,12 @@ Public Class ComparableFile
                         ' 表示するためのハンドルを得る
                         hView2 = OpenFileMapping(FILE_MAP_READ, 0, "file2")
 
+                        ' A file that can't be opened or mapped is an error, not a mismatch.
+                        If hOpened1 = INVALID_HANDLE_VALUE Or hOpened2 = INVALID_HANDLE_VALUE Or hView1 = 0 Or hView2 = 0 Then
+                            ret = 2
+                            Return ret
+                        End If
+
                         ' マップファイルから一定量の読み込み実行
                         For i = 0 To mobjFileInfo.Length \ lngFileSize - 1
                             ' The For loop leaves i one past the last full chunk, so the tail
@@ -238,7 +244,7 @@ Public Class ComparableFile
                         ' エラートラップ終端
                     Catch ex
                         ' Any exception gives 2; Finally still closes all six handles before the
-                        ' value is returned.
+                        ' value is returned, as it does for a handle that failed above.
                         ret = 2
                         Return ret
                     Finally
@@ -400,8 +406,12 @@ Public Class ComparableFile
                     System.IO.FileAccess.Read)
         Dim md5 As System.Security.Cryptography.MD5CryptoServiceProvider = _
             New System.Security.Cryptography.MD5CryptoServiceProvider()
-        Dim md5Hash As Byte() = md5.ComputeHash(hs)
-        hs.Close()
+        Dim md5Hash As Byte()
+        Try
+            md5Hash = md5.ComputeHash(hs)
+        Finally
+            hs.Close()
+        End Try
         hs = Nothing
         md5 = Nothing
         Return ByteArrayToString(md5Hash)
