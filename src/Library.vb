@@ -163,7 +163,7 @@ Public NotInheritable Class Library
         Catch e As Net.Mail.SmtpException
             ' When the server rejects the size of a message with an attachment, the same message is
             ' sent once more without it.
-            If e.StatusCode = Net.Mail.SmtpStatusCode.ExceededStorageAllocation AndAlso strAttachFilePath <> "" Then
+            If e.StatusCode = Net.Mail.SmtpStatusCode.ExceededStorageAllocation AndAlso File.Exists(strAttachFilePath) Then
                 SendMail(strMessageFrom, strMessageTo, _
                          strMessageSubject, strMessageBody, "")
             Else
