@@ -636,7 +636,6 @@ Public Class Form1
             ' read, is not added.
             MessageBox.Show(ex.Message & vbCrLf & "Path:" & argStrPath, _
                             "ERROR", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Return False
         Finally
             'マウスポインタを元に戻す
             Cursor.Current = currentCursor
