@@ -52,7 +52,6 @@ Public Class ComparableFile
     ''' </summary>
     Public Function CompareRelativeFilePath(ByRef argComparableFile As ComparableFile) As Boolean
         Const THIS_METHOD_NAME As String = "CompareRelativeFilePath"
-        Dim objWriteLine As StreamWriter
         Dim blRet As Boolean
 
         ''Donot Compare directory
@@ -79,7 +78,6 @@ Public Class ComparableFile
     ''---------------------------------------------------------------------------
     Private Function CompareFileSize(ByRef argComparableFile As ComparableFile) As Boolean
         Const THIS_METHOD_NAME As String = "CompareFileSize"
-        Dim objWriteLine As StreamWriter
         Dim blRet As Boolean
 
         If mobjFileInfo.Length = argComparableFile.mobjFileInfo.Length Then
@@ -162,7 +160,6 @@ Public Class ComparableFile
         Dim si As SYSTEM_INFO
         Dim lngFileSize As Integer
         Dim i As Long
-        Dim lngOffset As Long
         Dim lngLast As Integer
         Dim ex As Exception
 
@@ -351,7 +348,6 @@ Public Class ComparableFile
         ' Uses the same shortcuts as CompareBinaryData. Only IOException is caught and mapped to
         ' 2; any other exception propagates to the caller.
         Const THIS_METHOD_NAME As String = "CompareHashCode"
-        Dim blRet As Boolean
         Dim ret As Integer
         Dim ex As IOException
 
@@ -452,9 +448,7 @@ Public Class ComparableFile
         ' gives a limit of 104,857,600 bytes, so a file of exactly that size is hashed. A length
         ' mismatch is still caught inside either method.
         Const THIS_METHOD_NAME As String = "CompareBinaryAndHashCode"
-        Dim blRet As Boolean
         Dim ret As Integer
-        Dim ex As IOException
 
         ''コンペア元ファイルのファイルサイズ判定
         If ((SettingData.Instance.BinaryCompSize * 1024 * 1024) > mobjFileInfo.Length) Then
@@ -484,7 +478,6 @@ Public Class ComparableFile
         ' All enabled checks run even after one fails, so every field of argCompResult is filled.
         ' A disabled check is recorded as passing: True, or 0 for Binary.
         Const THIS_METHOD_NAME As String = "CompareFileInfo"
-        Dim objWriteLine As StreamWriter
         Dim blRet As Boolean
 
         ''更新日付チェック
