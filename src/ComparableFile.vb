@@ -166,17 +166,17 @@ Public Class ComparableFile
 
         ''ファイルサイズが異なればバイナリも異なる
         If mobjFileInfo.Length <> argComparableFile.FileInfo.Length Then
-            ret = 1
+            ret = BinaryResult.NotMatch
 
         Else
             ''コンペアファイルサイズが０の場合、バイナリは同一なのでTrue
             If mobjFileInfo.Length = 0 And argComparableFile.FileInfo.Length = 0 Then
-                ret = 0
+                ret = BinaryResult.Match
             Else
 
                 ''コンペア対象が自己の場合同一なのでTrue
                 If mobjFileInfo.FullName = argComparableFile.FileInfo.FullName Then
-                    ret = 0
+                    ret = BinaryResult.Match
                 Else
                     ' この端末のシステム情報を取得する（主にページサイズ・割り当て単位を調べる）
                     GetSystemInfo(si)
@@ -193,14 +193,14 @@ Public Class ComparableFile
                     ' granularity a chunk is 32,768,000 bytes.
                     Try
                         ' ファイルの処理用データ作成
-                        hOpened1 = CreateFileInt(mobjFileInfo.FullName, GENERIC_READ, FILE_SHARE_READ, 0, OPEN_EXISTING, 128, 0)
+                        hOpened1 = CreateFileInt(mobjFileInfo.FullName, GENERIC_READ, FILE_SHARE_READ, 0, OPEN_EXISTING, FILE_ATTRIBUTE_NORMAL, 0)
                         ' マップファイルを開く
                         hMapping1 = CreateFileMappingInt(hOpened1, 0, PAGE_READONLY, 0, 0, "file1")
                         ' 表示するためのハンドルを得る
                         hView1 = OpenFileMapping(FILE_MAP_READ, 0, "file1")
 
                         ' ファイルの処理用データ作成
-                        hOpened2 = CreateFileInt(argComparableFile.FileInfo.FullName, GENERIC_READ, FILE_SHARE_READ, 0, OPEN_EXISTING, 128, 0)
+                        hOpened2 = CreateFileInt(argComparableFile.FileInfo.FullName, GENERIC_READ, FILE_SHARE_READ, 0, OPEN_EXISTING, FILE_ATTRIBUTE_NORMAL, 0)
                         ' マップファイルを開く
                         hMapping2 = CreateFileMappingInt(hOpened2, 0, PAGE_READONLY, 0, 0, "file2")
                         ' 表示するためのハンドルを得る
@@ -208,7 +208,7 @@ Public Class ComparableFile
 
                         ' A file that can't be opened or mapped is an error, not a mismatch.
                         If hOpened1 = INVALID_HANDLE_VALUE Or hOpened2 = INVALID_HANDLE_VALUE Or hView1 = 0 Or hView2 = 0 Then
-                            ret = 2
+                            ret = BinaryResult.Fail
                             Return ret
                         End If
 
@@ -242,7 +242,7 @@ Public Class ComparableFile
                     Catch ex
                         ' Any exception gives 2; Finally still closes all six handles before the
                         ' value is returned, as it does for a handle that failed above.
-                        ret = 2
+                        ret = BinaryResult.Fail
                         Return ret
                     Finally
                         ' マッピングオブジェクト一通りのクローズ
@@ -259,10 +259,10 @@ Public Class ComparableFile
                     ''比較結果
                     If blRet = True Then
                         ''比較対象バイナリ一致
-                        ret = 0
+                        ret = BinaryResult.Match
                     Else
                         ''比較対象バイナリ不一致
-                        ret = 1
+                        ret = BinaryResult.NotMatch
                     End If
                 End If
             End If
@@ -353,30 +353,30 @@ Public Class ComparableFile
 
         ''ファイルサイズが異なればバイナリも異なる
         If mobjFileInfo.Length <> argComparableFile.FileInfo.Length Then
-            ret = 1
+            ret = BinaryResult.NotMatch
 
         Else
             ''コンペアファイルサイズが０の場合、バイナリは同一なのでTrue
             If mobjFileInfo.Length = 0 And argComparableFile.FileInfo.Length = 0 Then
-                ret = 0
+                ret = BinaryResult.Match
             Else
 
                 ''コンペア対象が自己の場合同一なのでTrue
                 If mobjFileInfo.FullName = argComparableFile.FileInfo.FullName Then
-                    ret = 0
+                    ret = BinaryResult.Match
                 Else
                     Try
                         ''ハッシュファイル比較
                         If GetHashCodeString(mobjFileInfo.FullName) = _
                                    GetHashCodeString(argComparableFile.FileInfo.FullName) Then
-                            ret = 0
+                            ret = BinaryResult.Match
                             ' Exit Try skips the assignment of 1 below.
                             Exit Try
                         End If
-                        ret = 1
+                        ret = BinaryResult.NotMatch
 
                     Catch ex
-                        ret = 2
+                        ret = BinaryResult.Fail
                     End Try
 
                 End If
@@ -511,11 +511,11 @@ Public Class ComparableFile
                 argCompResult.Binary = Me.CompareBinaryAndHashCode(argComparableFile)
             End If
         Else
-            argCompResult.Binary = 0
+            argCompResult.Binary = BinaryResult.Match
         End If
 
         ''総合チェック結果
-        If (argCompResult.Binary = 0) And _
+        If (argCompResult.Binary = BinaryResult.Match) And _
            (argCompResult.FileSize = True) And _
            (argCompResult.LastWriteTime = True) Then
             ' Binary must be 0; both 1 (different) and 2 (error) make the overall result False.

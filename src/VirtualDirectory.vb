@@ -225,7 +225,7 @@ Public Class VirtualDirectory
                         Dim tempBinaryResult As CompResult
                         tempBinaryResult.FileSize = True 'ファイルサイズはとる
                         tempBinaryResult.LastWriteTime = True
-                        tempBinaryResult.Binary = 0
+                        tempBinaryResult.Binary = BinaryResult.Match
 
 
                         '日付とサイズとバイナリコンペア ． 出力
