@@ -334,10 +334,10 @@ Module mdlAPI
 ' オブジェクトを閉じます。
     Public Declare Function CloseHandle Lib "kernel32" (ByVal hObject As Integer) As Integer
 ' 開いた既存のファイルやメモリ
-    Public Declare Function CreateFileInt Lib "kernel32" Alias "CreateFileA" (ByVal lpFileName As String, ByVal dwdesiredAccess As Integer, ByVal dwShareMode As Integer, ByVal lpSecurityAtributes As Integer, ByVal dwCreateDisposition As Integer, ByVal dwFlagsAndAttributes As Integer, ByVal hTemplateFile As Integer) As Integer
+    Public Declare Function CreateFileInt Lib "kernel32" Alias "CreateFileA" (ByVal lpFileName As String, ByVal dwdesiredAccess As Integer, ByVal dwShareMode As Integer, ByVal lpSecurityAttributes As Integer, ByVal dwCreationDisposition As Integer, ByVal dwFlagsAndAttributes As Integer, ByVal hTemplateFile As Integer) As Integer
 
 ' ファイルのマッピングを作成します
-    Public Declare Function CreateFileMappingInt Lib "kernel32" Alias "CreateFileMappingA" (ByVal hFile As Integer, ByVal lpFileMapingAttributes As Integer, ByVal flProtect As Integer, ByVal dwMaximumSizeHight As Integer, ByVal dwMaximumSizeLow As Integer, ByVal lpName As String) As Integer
+    Public Declare Function CreateFileMappingInt Lib "kernel32" Alias "CreateFileMappingA" (ByVal hFile As Integer, ByVal lpFileMappingAttributes As Integer, ByVal flProtect As Integer, ByVal dwMaximumSizeHigh As Integer, ByVal dwMaximumSizeLow As Integer, ByVal lpName As String) As Integer
 ' マッピング名をファイルマッピングオブジェクトに変換します。
     Public Declare Function OpenFileMapping Lib "kernel32" Alias "OpenFileMappingA" (ByVal dwDesiredAccess As Integer, ByVal bInheritHandle As Integer, ByVal lpName As String) As Integer
 ' ファイルのビューを作成します。

@@ -40,10 +40,10 @@ Friend Structure SYSTEM_INFO
     Public dwOemID As Integer
     Public dwPageSize As Integer
     Public lpMinimumApplicationAddress As Integer
-    Public lpMaximumApplicarionAddress As Integer
-    Public dwActiveProcessMask As Integer
-    Public dwNumberOfProcessorors As Integer
-    Public dwProcessorStructure As Integer
+    Public lpMaximumApplicationAddress As Integer
+    Public dwActiveProcessorMask As Integer
+    Public dwNumberOfProcessors As Integer
+    Public dwProcessorType As Integer
     Public dwAllocationGranularity As Integer
     Public dwReserved As Integer
 End Structure
