@@ -86,7 +86,7 @@ Partial Class Form1
         Me.bgWorker2 = New System.ComponentModel.BackgroundWorker
         Me.MenuStrip = New System.Windows.Forms.MenuStrip
         Me.FILEToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.終了ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.HELPToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.VERSIONToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.StatusStrip1 = New System.Windows.Forms.StatusStrip
@@ -797,17 +797,17 @@ Partial Class Form1
         '
         'FILEToolStripMenuItem
         '
-        Me.FILEToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem})
+        Me.FILEToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.終了ToolStripMenuItem})
         Me.FILEToolStripMenuItem.Name = "FILEToolStripMenuItem"
         Me.FILEToolStripMenuItem.Size = New System.Drawing.Size(40, 20)
         Me.FILEToolStripMenuItem.Text = "FILE"
         '
-        'ToolStripMenuItem
+        '終了ToolStripMenuItem
         '
-        Me.ToolStripMenuItem.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
-        Me.ToolStripMenuItem.Name = "ToolStripMenuItem"
-        Me.ToolStripMenuItem.Size = New System.Drawing.Size(90, 22)
-        Me.ToolStripMenuItem.Text = "Exit"
+        Me.終了ToolStripMenuItem.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
+        Me.終了ToolStripMenuItem.Name = "終了ToolStripMenuItem"
+        Me.終了ToolStripMenuItem.Size = New System.Drawing.Size(90, 22)
+        Me.終了ToolStripMenuItem.Text = "Exit"
         '
         'HELPToolStripMenuItem
         '
@@ -941,7 +941,7 @@ Partial Class Form1
     Friend WithEvents bgWorker2 As System.ComponentModel.BackgroundWorker
     Friend WithEvents MenuStrip As System.Windows.Forms.MenuStrip
     Friend WithEvents FILEToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 終了ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents HELPToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents VERSIONToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Directory1_ListView As System.Windows.Forms.ListView

@@ -994,7 +994,7 @@ Public Class Form1
     ''' </summary>
     Private Sub 終了ToolStripMenuItem_Click(ByVal sender As System.Object, _
                                             ByVal e As System.EventArgs) _
-                                            Handles ToolStripMenuItem.Click
+                                            Handles 終了ToolStripMenuItem.Click
 
         ' The options are saved before Application.Exit, so the Exit menu keeps the same settings
         ' as closing the window.

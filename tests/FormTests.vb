@@ -152,7 +152,7 @@ Public Class FormTests
                                  Dim form As New Form1()
                                  AddHandler form.Shown, Sub()
                                                             form.TimeDelay_NumericUpDown.Value = 4
-                                                            form.ToolStripMenuItem.PerformClick()
+                                                            form.終了ToolStripMenuItem.PerformClick()
                                                         End Sub
                                  Application.Run(form)
                              End Sub)
