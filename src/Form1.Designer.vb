@@ -69,13 +69,13 @@ Partial Class Form1
         Me.DoCopyAndComp_CheckBox = New System.Windows.Forms.CheckBox
         Me.DoOverWrite_CheckBox = New System.Windows.Forms.CheckBox
         Me.GroupBox5 = New System.Windows.Forms.GroupBox
-        Me.CheckDataTime_CheckBox = New System.Windows.Forms.CheckBox
+        Me.CheckDateTime_CheckBox = New System.Windows.Forms.CheckBox
         Me.CheckSize_CheckBox = New System.Windows.Forms.CheckBox
         Me.SetResultFilePath_Button = New System.Windows.Forms.Button
         Me.ResultFilePath_CheckBox = New System.Windows.Forms.CheckBox
         Me.TimeDelay_NumericUpDown = New System.Windows.Forms.NumericUpDown
         Me.BinaryCompSize_NumericUpDown = New System.Windows.Forms.NumericUpDown
-        Me.ResulFilePath_TextBox = New System.Windows.Forms.TextBox
+        Me.ResultFilePath_TextBox = New System.Windows.Forms.TextBox
         Me.Label1 = New System.Windows.Forms.Label
         Me.Label2 = New System.Windows.Forms.Label
         Me.CheckAllBin_RadioButton = New System.Windows.Forms.RadioButton
@@ -623,13 +623,13 @@ Partial Class Form1
         '
         'GroupBox5
         '
-        Me.GroupBox5.Controls.Add(Me.CheckDataTime_CheckBox)
+        Me.GroupBox5.Controls.Add(Me.CheckDateTime_CheckBox)
         Me.GroupBox5.Controls.Add(Me.CheckSize_CheckBox)
         Me.GroupBox5.Controls.Add(Me.SetResultFilePath_Button)
         Me.GroupBox5.Controls.Add(Me.ResultFilePath_CheckBox)
         Me.GroupBox5.Controls.Add(Me.TimeDelay_NumericUpDown)
         Me.GroupBox5.Controls.Add(Me.BinaryCompSize_NumericUpDown)
-        Me.GroupBox5.Controls.Add(Me.ResulFilePath_TextBox)
+        Me.GroupBox5.Controls.Add(Me.ResultFilePath_TextBox)
         Me.GroupBox5.Controls.Add(Me.Label1)
         Me.GroupBox5.Controls.Add(Me.Label2)
         Me.GroupBox5.Controls.Add(Me.CheckAllBin_RadioButton)
@@ -643,15 +643,15 @@ Partial Class Form1
         Me.GroupBox5.TabStop = False
         Me.GroupBox5.Text = "コンペア条件"
         '
-        'CheckDataTime_CheckBox
+        'CheckDateTime_CheckBox
         '
-        Me.CheckDataTime_CheckBox.AutoSize = True
-        Me.CheckDataTime_CheckBox.Location = New System.Drawing.Point(14, 18)
-        Me.CheckDataTime_CheckBox.Name = "CheckDataTime_CheckBox"
-        Me.CheckDataTime_CheckBox.Size = New System.Drawing.Size(124, 16)
-        Me.CheckDataTime_CheckBox.TabIndex = 0
-        Me.CheckDataTime_CheckBox.Text = "更新日時を比較する"
-        Me.CheckDataTime_CheckBox.UseVisualStyleBackColor = True
+        Me.CheckDateTime_CheckBox.AutoSize = True
+        Me.CheckDateTime_CheckBox.Location = New System.Drawing.Point(14, 18)
+        Me.CheckDateTime_CheckBox.Name = "CheckDateTime_CheckBox"
+        Me.CheckDateTime_CheckBox.Size = New System.Drawing.Size(124, 16)
+        Me.CheckDateTime_CheckBox.TabIndex = 0
+        Me.CheckDateTime_CheckBox.Text = "更新日時を比較する"
+        Me.CheckDateTime_CheckBox.UseVisualStyleBackColor = True
         '
         'CheckSize_CheckBox
         '
@@ -701,14 +701,14 @@ Partial Class Form1
         Me.BinaryCompSize_NumericUpDown.TabIndex = 5
         Me.BinaryCompSize_NumericUpDown.Value = New Decimal(New Integer() {500, 0, 0, 0})
         '
-        'ResulFilePath_TextBox
+        'ResultFilePath_TextBox
         '
-        Me.ResulFilePath_TextBox.AllowDrop = True
-        Me.ResulFilePath_TextBox.Enabled = False
-        Me.ResulFilePath_TextBox.Location = New System.Drawing.Point(40, 241)
-        Me.ResulFilePath_TextBox.Name = "ResulFilePath_TextBox"
-        Me.ResulFilePath_TextBox.Size = New System.Drawing.Size(385, 19)
-        Me.ResulFilePath_TextBox.TabIndex = 12
+        Me.ResultFilePath_TextBox.AllowDrop = True
+        Me.ResultFilePath_TextBox.Enabled = False
+        Me.ResultFilePath_TextBox.Location = New System.Drawing.Point(40, 241)
+        Me.ResultFilePath_TextBox.Name = "ResultFilePath_TextBox"
+        Me.ResultFilePath_TextBox.Size = New System.Drawing.Size(385, 19)
+        Me.ResultFilePath_TextBox.TabIndex = 12
         '
         'Label1
         '
@@ -891,7 +891,7 @@ Partial Class Form1
     Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
-    Friend WithEvents CheckDataTime_CheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckDateTime_CheckBox As System.Windows.Forms.CheckBox
     Friend WithEvents CheckSize_CheckBox As System.Windows.Forms.CheckBox
     Friend WithEvents TimeDelay_NumericUpDown As System.Windows.Forms.NumericUpDown
     Friend WithEvents Label1 As System.Windows.Forms.Label
@@ -901,7 +901,7 @@ Partial Class Form1
     Friend WithEvents CheckAllBin_RadioButton As System.Windows.Forms.RadioButton
     Friend WithEvents CheckBinComp_CheckBox As System.Windows.Forms.CheckBox
     Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents ResulFilePath_TextBox As System.Windows.Forms.TextBox
+    Friend WithEvents ResultFilePath_TextBox As System.Windows.Forms.TextBox
     Friend WithEvents SetResultFilePath_Button As System.Windows.Forms.Button
     Friend WithEvents ResultFilePath_CheckBox As System.Windows.Forms.CheckBox
     Friend WithEvents TabPage3 As System.Windows.Forms.TabPage

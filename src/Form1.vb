@@ -292,7 +292,7 @@ Public Class Form1
     ''' </summary>
     Private Sub SetOptionData()
 
-        SettingData.Instance.CheckDateTime = Me.CheckDataTime_CheckBox.Checked
+        SettingData.Instance.CheckDateTime = Me.CheckDateTime_CheckBox.Checked
         ' NumericUpDown keeps 0 decimal places by default, so CInt loses nothing here.
         SettingData.Instance.TimeDelay = CInt(Me.TimeDelay_NumericUpDown.Value)
         SettingData.Instance.CheckSize = Me.CheckSize_CheckBox.Checked
@@ -309,7 +309,7 @@ Public Class Form1
 
         If Me.ResultFilePath_CheckBox.Checked = True Then
             ' The typed path is taken as it is. It is validated later by CheckWritablePath.
-            SettingData.Instance.ResultFilePath = Me.ResulFilePath_TextBox.Text
+            SettingData.Instance.ResultFilePath = Me.ResultFilePath_TextBox.Text
         Else
             ' With no path given, the result goes to CTUResult.txt in the current directory at the
             ' time of the call.
@@ -383,10 +383,10 @@ Public Class Form1
         If SettingData.LoadFromXmlFile() = True Then
 
             Me.ResultFilePath_CheckBox.Checked = SettingData.Instance.SpecifyResultFilePath
-            Me.ResulFilePath_TextBox.Text = SettingData.Instance.ResultFilePath
+            Me.ResultFilePath_TextBox.Text = SettingData.Instance.ResultFilePath
 
             '以下の設定は、リバース
-            Me.CheckDataTime_CheckBox.Checked = SettingData.Instance.CheckDateTime
+            Me.CheckDateTime_CheckBox.Checked = SettingData.Instance.CheckDateTime
             ' A stored value outside the control's Minimum and Maximum throws here. TimeDelay
             ' keeps the default range of 0 to 100, and BinaryCompSize allows 0 to 10000.
             Me.TimeDelay_NumericUpDown.Value = SettingData.Instance.TimeDelay
@@ -421,7 +421,7 @@ Public Class Form1
     ''' </summary>
     Private Sub TextBox_DragEnter(ByVal sender As System.Object, _
                                   ByVal e As System.Windows.Forms.DragEventArgs) _
-                                  Handles ResulFilePath_TextBox.DragEnter, _
+                                  Handles ResultFilePath_TextBox.DragEnter, _
                                           DestDirectory_TextBox.DragEnter, _
                                           Directory1_ListView.DragEnter, _
                                           Directory2_ListView.DragEnter, _
@@ -441,7 +441,7 @@ Public Class Form1
     ''' </summary>
     Private Sub TextBox_DragDrop(ByVal sender As System.Object, _
                                  ByVal e As System.Windows.Forms.DragEventArgs) _
-                                 Handles ResulFilePath_TextBox.DragDrop, _
+                                 Handles ResultFilePath_TextBox.DragDrop, _
                                          DestDirectory_TextBox.DragDrop, _
                                          SourcePath_ListView.DragDrop, _
                                          Directory1_ListView.DragDrop, _
@@ -461,10 +461,10 @@ Public Class Form1
         ' wins.
         For count = 0 To strFilePathArray.Length - 1
 
-            If sender Is Me.ResulFilePath_TextBox Then
+            If sender Is Me.ResultFilePath_TextBox Then
 
                 '設定ファイルパスの場合
-                Me.ResulFilePath_TextBox.Text = strFilePathArray(count)
+                Me.ResultFilePath_TextBox.Text = strFilePathArray(count)
 
             ElseIf sender Is Me.DestDirectory_TextBox Then
 
@@ -674,9 +674,9 @@ Public Class Form1
 
 #Region "コンペア条件を記述するべくして付けられたすべての処理です。"
 
-    Private Sub CheckDataTime_CheckBox_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckDataTime_CheckBox.CheckedChanged
+    Private Sub CheckDateTime_CheckBox_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckDateTime_CheckBox.CheckedChanged
         ' The tolerance in seconds applies only when date comparison is on.
-        If Me.CheckDataTime_CheckBox.Checked = True Then
+        If Me.CheckDateTime_CheckBox.Checked = True Then
             Me.TimeDelay_NumericUpDown.Enabled = True
             Me.Label1.Enabled = True
         Else
@@ -732,7 +732,7 @@ Public Class Form1
         diag.CheckPathExists = False
 
         If diag.ShowDialog() = DialogResult.OK Then
-            Me.ResulFilePath_TextBox.Text = diag.FileName
+            Me.ResultFilePath_TextBox.Text = diag.FileName
         End If
     End Sub
 
@@ -740,10 +740,10 @@ Public Class Form1
                                                        ByVal e As System.EventArgs) _
                                                        Handles ResultFilePath_CheckBox.CheckedChanged
         If Me.ResultFilePath_CheckBox.Checked = True Then
-            Me.ResulFilePath_TextBox.Enabled = True
+            Me.ResultFilePath_TextBox.Enabled = True
             Me.SetResultFilePath_Button.Enabled = True
         Else
-            Me.ResulFilePath_TextBox.Enabled = False
+            Me.ResultFilePath_TextBox.Enabled = False
             Me.SetResultFilePath_Button.Enabled = False
         End If
     End Sub

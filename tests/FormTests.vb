@@ -17,7 +17,7 @@ Public Class FormTests
         SettingData.Instance = Nothing
 
         Using form As New Form1()
-            Assert.True(form.CheckDataTime_CheckBox.Checked)
+            Assert.True(form.CheckDateTime_CheckBox.Checked)
             Assert.Equal(7D, form.TimeDelay_NumericUpDown.Value)
             Assert.True(form.CheckAllBin_RadioButton.Checked)
             Assert.Equal(50D, form.BinaryCompSize_NumericUpDown.Value)
@@ -77,7 +77,7 @@ Public Class FormTests
 
             Directory.CreateDirectory(side2)
             form.ResultFilePath_CheckBox.Checked = True
-            form.ResulFilePath_TextBox.Text = Path.Combine(Root, "no", "such", "CTUResult.txt")
+            form.ResultFilePath_TextBox.Text = Path.Combine(Root, "no", "such", "CTUResult.txt")
             Assert.StartsWith("チェック結果出力ファイルのオープンに失敗しました。", Assert.Single(Boxes(Sub() form.CompStart_Button.PerformClick())))
 
             Assert.False(form.bgWorker1.IsBusy)
