@@ -62,7 +62,7 @@ Public Class DifferentChecker
     Public Function go(ByVal worker As System.ComponentModel.BackgroundWorker, ByVal e As System.ComponentModel.DoWorkEventArgs) As Boolean
 
         Dim sw As Stopwatch = New Stopwatch
-        Dim objErros As String
+        Dim objErrors As String
 
         sw.Start()
         ' File mode is taken only when each side holds exactly one path and both are existing
@@ -86,16 +86,16 @@ Public Class DifferentChecker
             End If
 
             ''相対パスのユニークチェック
-            objErros = ""
+            objErrors = ""
             ' Matching is by relative path, so neither side may hold duplicates before
             ' CompDirectory runs. All roots of a side share one VirtualDirectory, which is where
             ' duplicates can arise.
-            If mVirtualDirectory1.CheckUniqueRelativeFilePath(objErros) = False Then
-                MessageBox.Show("Director/FilePath1に同一の相対ディレクトリ/ファイルパスが存在するためチェックできません。" + vbCrLf + objErros, "ERROR", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            If mVirtualDirectory1.CheckUniqueRelativeFilePath(objErrors) = False Then
+                MessageBox.Show("Director/FilePath1に同一の相対ディレクトリ/ファイルパスが存在するためチェックできません。" + vbCrLf + objErrors, "ERROR", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return False
             End If
-            If mVirtualDirectory2.CheckUniqueRelativeFilePath(objErros) = False Then
-                MessageBox.Show("Director/FilePath2に同一の相対ディレクトリ/ファイルパスが存在するためチェックできません。" + vbCrLf + objErros, "ERROR", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            If mVirtualDirectory2.CheckUniqueRelativeFilePath(objErrors) = False Then
+                MessageBox.Show("Director/FilePath2に同一の相対ディレクトリ/ファイルパスが存在するためチェックできません。" + vbCrLf + objErrors, "ERROR", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return False
             End If
 

@@ -91,12 +91,12 @@ Public Class VirtualDirectory
             Try
 
                 'ファイル情報を取得する
-                Dim diInfo As New FileInfo(argPath)
+                Dim fiInfo As New FileInfo(argPath)
 
                 ' For a single file, the base is the file's own folder.
                 Dim tempFile As New ComparableFile 'コレクションにファイル情報として追加するオブジェクト
-                tempFile.FileInfo = diInfo 'ファイルパスを取得
-                tempFile.SetRelativeFilePath(diInfo.DirectoryName) 'argPass(デフォルトは"")からの相対パスをセット
+                tempFile.FileInfo = fiInfo 'ファイルパスを取得
+                tempFile.SetRelativeFilePath(fiInfo.DirectoryName) 'argPass(デフォルトは"")からの相対パスをセット
 
                 mcolComparableFile.Add(tempFile)
 
@@ -209,7 +209,7 @@ Public Class VirtualDirectory
                 msg.MainMsg = buf.ToString
                 worker.ReportProgress(CInt(count / total * 100), msg)
 
-                For Each tempVDirectory As ComparableFile In argDirectory.mcolComparableFile
+                For Each tempCompFile As ComparableFile In argDirectory.mcolComparableFile
 
                     ' Checked in the inner loop as well, so a cancel is seen during a long
                     ' scan of the other side.
@@ -218,18 +218,18 @@ Public Class VirtualDirectory
                         Return False
                     End If
 
-                    If ComparableFile.CompareRelativeFilePath(tempVDirectory) = True Then 'パスが一致していた場合
+                    If ComparableFile.CompareRelativeFilePath(tempCompFile) = True Then 'パスが一致していた場合
 
                         ' Preset to the passing values, so a cell stays blank for any part
                         ' CompareFileInfo does not mark.
-                        Dim tempBinaryResult As CompResult
-                        tempBinaryResult.FileSize = True 'ファイルサイズはとる
-                        tempBinaryResult.LastWriteTime = True
-                        tempBinaryResult.Binary = BinaryResult.Match
+                        Dim tempCompResult As CompResult
+                        tempCompResult.FileSize = True 'ファイルサイズはとる
+                        tempCompResult.LastWriteTime = True
+                        tempCompResult.Binary = BinaryResult.Match
 
 
                         '日付とサイズとバイナリコンペア ． 出力
-                        If ComparableFile.CompareFileInfo(tempVDirectory, tempBinaryResult) = False Then  '日付またはサイズが一致しない
+                        If ComparableFile.CompareFileInfo(tempCompFile, tempCompResult) = False Then  '日付またはサイズが一致しない
 
                             Dim tempResultInfo As ResultInfo
                             tempResultInfo.strFileName = ComparableFile.RelativeFilePath
@@ -237,11 +237,11 @@ Public Class VirtualDirectory
                             ' the width GetOutDateTime pads blanks to.
                             tempResultInfo.strDateTime1 = ComparableFile.FileInfo.LastWriteTime.ToString("yyyy/MM/dd HH:mm:ss")
                             tempResultInfo.strFileSize1 = ComparableFile.FileInfo.Length.ToString
-                            tempResultInfo.strDateTime2 = tempVDirectory.FileInfo.LastWriteTime.ToString("yyyy/MM/dd HH:mm:ss")
-                            tempResultInfo.strFileSize2 = tempVDirectory.FileInfo.Length.ToString
+                            tempResultInfo.strDateTime2 = tempCompFile.FileInfo.LastWriteTime.ToString("yyyy/MM/dd HH:mm:ss")
+                            tempResultInfo.strFileSize2 = tempCompFile.FileInfo.Length.ToString
 
 
-                            tempResultInfo.strCheckResult = CTU.Result.Instance.GetCompResultInfo(tempBinaryResult)
+                            tempResultInfo.strCheckResult = CTU.Result.Instance.GetCompResultInfo(tempCompResult)
 
                             ' Every row goes through SetMaxLength so the report widths cover
                             ' it.
@@ -252,7 +252,7 @@ Public Class VirtualDirectory
 
                         isMatch = True
                         'リストから一致したものを削除
-                        argDirectory.mcolComparableFile.Remove(tempVDirectory)
+                        argDirectory.mcolComparableFile.Remove(tempCompFile)
                         ' Leaving the loop right after Remove is required. Continuing a For
                         ' Each over a list that was just changed throws.
                         Exit For
