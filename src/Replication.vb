@@ -57,8 +57,8 @@ Public Class Replication
                 Dim msg As MessageInfo
                 msg.MainMsg = "ファイルをコピーしています。"
                 msg.SubMsg = System.IO.Path.GetFileName(strSource)
-                msg.ProgressMsg = CInt(CDbl(mlngFileCount) / CDbl(mlngMaxFileCount) * 100).ToString + "% (" + mlngFileCount.ToString + "/" + mlngMaxFileCount.ToString + "件)"
-                worker.ReportProgress(CInt(CDbl(mlngFileCount) / CDbl(mlngMaxFileCount) * 100), msg)
+                msg.ProgressMsg = CInt(mlngFileCount / mlngMaxFileCount * 100).ToString + "% (" + mlngFileCount.ToString + "/" + mlngMaxFileCount.ToString + "件)"
+                worker.ReportProgress(CInt(mlngFileCount / mlngMaxFileCount * 100), msg)
 
                 If Library.CopyFile(strSource, SettingData.Instance.DestPath, _
                               SettingData.Instance.DoOverWrite) = False Then
@@ -127,8 +127,8 @@ Public Class Replication
                     '処理中メッセージ
                     msg.MainMsg = "ファイルをコピーしています。"
                     msg.SubMsg = System.IO.Path.GetFileName(srcFile)
-                    msg.ProgressMsg = CInt(CDbl(mlngFileCount) / CDbl(mlngMaxFileCount) * 100).ToString + "% (" + mlngFileCount.ToString + "/" + mlngMaxFileCount.ToString + "件)"
-                    worker.ReportProgress(CInt(CDbl(mlngFileCount) / CDbl(mlngMaxFileCount) * 100), msg)
+                    msg.ProgressMsg = CInt(mlngFileCount / mlngMaxFileCount * 100).ToString + "% (" + mlngFileCount.ToString + "/" + mlngMaxFileCount.ToString + "件)"
+                    worker.ReportProgress(CInt(mlngFileCount / mlngMaxFileCount * 100), msg)
 
                     File.Copy(srcFile, desFile, True)
 
@@ -147,8 +147,8 @@ Public Class Replication
                     '処理中メッセージ
                     msg.MainMsg = "ファイルをコピーしています。"
                     msg.SubMsg = System.IO.Path.GetFileName(srcFile)
-                    msg.ProgressMsg = CInt(CDbl(mlngFileCount) / CDbl(mlngMaxFileCount) * 100).ToString + "% (" + mlngFileCount.ToString + "/" + mlngMaxFileCount.ToString + "件)"
-                    worker.ReportProgress(CInt(CDbl(mlngFileCount) / CDbl(mlngMaxFileCount) * 100), msg)
+                    msg.ProgressMsg = CInt(mlngFileCount / mlngMaxFileCount * 100).ToString + "% (" + mlngFileCount.ToString + "/" + mlngMaxFileCount.ToString + "件)"
+                    worker.ReportProgress(CInt(mlngFileCount / mlngMaxFileCount * 100), msg)
 
                     ' Skipped files still advance the counter, so the count reaches the total.
                     If File.Exists(desFile) = False Then
