@@ -958,7 +958,7 @@ Public Class Form1
 
 #Region "メールに関してです。"
 
-    Private Sub MailSend_CheckBox_CheckedChanged(ByVal sender As System.Object, _
+    Private Sub SendMail_CheckBox_CheckedChanged(ByVal sender As System.Object, _
                                                  ByVal e As System.EventArgs) _
                                                  Handles SendMail_CheckBox.CheckedChanged
         If Me.SendMail_CheckBox.Checked Then
