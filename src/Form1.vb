@@ -617,10 +617,12 @@ Public Class Form1
         Try
             objFso = New Scripting.FileSystemObjectClass
             objFld = objFso.GetFolder(argStrPath)
+            ' Size walks the whole folder, so it is read once for the row and the total.
+            Dim lngSize As Long = CLng(objFld.Size)
 
             'ファイルを一覧にする
             Dim SubItems() As String = {objFld.Name, _
-                                        CStr(objFld.Size), _
+                                        CStr(lngSize), _
                                         objFld.Type, _
                                         CStr(objFld.DateLastModified), _
                                         objFld.Path}
@@ -629,7 +631,7 @@ Public Class Form1
             Me.SourcePath_ListView.Items.Add(New ListViewItem(SubItems))
 
             'サイズを設定
-            Me.mlngSourceSize += CLng(objFld.Size)
+            Me.mlngSourceSize += lngSize
 
         Catch ex As Exception
             ' A folder whose size can't be read, such as one holding a folder the user may not
